@@ -17,6 +17,10 @@ Public Class Form1
         Label1.Text = "Searching for hidden files. Please wait ..."
         PictureBox1.Show()
         Button1.Enabled = False
+        ' Each search reports only its own files.
+        intHiddenCnt = 0
+        intUnHiddenCnt = 0
+        ListBox1.Items.Clear()
         ' RunWorkerAsync throws if the worker is already busy, so the button stays disabled until
         ' RunWorkerCompleted turns it back on.
         BackgroundWorker1.RunWorkerAsync()
@@ -39,8 +43,8 @@ Public Class Form1
 
 
     ''' <summary>
-    ''' This runs on the UI thread, so controls are set directly. The counters are never reset, so a
-    ''' second search in the same session adds to the earlier totals.
+    ''' This runs on the UI thread, so controls are set directly. Button1_Click resets the counters,
+    ''' so the totals are this search's alone.
     ''' </summary>
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
         PictureBox1.Hide()
@@ -230,20 +234,23 @@ Public Class Form1
 
     ''' <summary>
     ''' Returns True only when Hidden was set at the moment of the call and SetAttributes did not
-    ''' throw. An exception goes back to the Catch in searchdrive, which skips the rest of that
-    ''' directory.
+    ''' throw. A file that cannot be read or changed, for example access denied, returns False,
+    ''' so searchdrive lists it as still hidden and goes on with the rest of that directory.
     ''' </summary>
     Function UnhideFiles(ByVal sPath As String) As Boolean
         Dim sAttrib As FileAttributes
-        sAttrib = File.GetAttributes(sPath)
+        Try
+            sAttrib = File.GetAttributes(sPath)
 
 
-        If sAttrib And FileAttributes.Hidden Then
-            ' ReadOnly, System and every other flag are written back unchanged.
-            sAttrib = RemoveAttribute(sAttrib, FileAttributes.Hidden)
-            File.SetAttributes(sPath, sAttrib)
-            Return True
-        End If
+            If sAttrib And FileAttributes.Hidden Then
+                ' ReadOnly, System and every other flag are written back unchanged.
+                sAttrib = RemoveAttribute(sAttrib, FileAttributes.Hidden)
+                File.SetAttributes(sPath, sAttrib)
+                Return True
+            End If
+        Catch
+        End Try
         Return False
     End Function
 

@@ -73,10 +73,12 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub MissingFolderAndVisibleFileAreLeftAlone()
+    Public Sub MissingFolderAndVisibleOrVanishedFilesAreLeftAlone()
         SearchDrive(folder)
         Assert.Empty(form.ListBox1.Items)
         Assert.False(form.UnhideFiles(MakeFile("e.jpg", False)))
+        ' A file that cannot be read or changed gives False, so the search goes on past it.
+        Assert.False(form.UnhideFiles(Path.Combine(folder, ".gone.jpg")))
     End Sub
 
 End Class
